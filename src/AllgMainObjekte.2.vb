@@ -16,7 +16,6 @@ Partial Public Class AllgMainObjekte
     Dim M_NewEntry As Boolean = False
     Dim DBObject As Object = New Object
     Dim Mymsg As MyMessage = New MyMessage
-    Dim evh As Generic_Event_Handler.Generic_Event_Handler = Globals.Generic_Event_Handler
     Dim sec As MySecurity = New MySecurity
     Dim Datenklasse As DataClass = New DataClass
 
@@ -349,8 +348,8 @@ Partial Public Class AllgMainObjekte
 
 
                 Case 2
-                    VerantwQUAVARELMa = Datenklasse.Get_Stammdaten("Personal", "Bezeichznung")
-                    Hauptnutzer = Datenklasse.Get_Stammdaten("Personal", "Bezeichznung")
+                    VerantwQUAVARELMa = Datenklasse.Get_Stammdaten("Personal", "Bezeichnung")
+                    Hauptnutzer = Datenklasse.Get_Stammdaten("Personal", "Bezeichnung")
                     lblEmail.Visible = True
                     txtMail.Visible = True
                     tsbtncopy1.Visible = True
@@ -552,7 +551,7 @@ Partial Public Class AllgMainObjekte
     ''' Forwards a double-click in the relations list to the host of this control.
     ''' </summary>
     Private Sub Beziehungen1_C1Beziehungen_DoubleClicked(keyvalue As Integer, Typ As String, NewWindows As Boolean) Handles Beziehungen1.C1Beziehungen_DoubleClicked
-        RaiseEvent Beziehungen_DoubleClicked(keyvalue, Type, NewWindows)
+        RaiseEvent Beziehungen_DoubleClicked(keyvalue, Typ, NewWindows)
     End Sub
 
 End Class

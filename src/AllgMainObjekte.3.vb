@@ -12,25 +12,6 @@ Partial Public Class AllgMainObjekte
 
 #Region "Deklarationen"
 
-    ''' <summary>
-    ''' gibt an welches Objekt ausgewählt ist. Bereich, Server, Netzanschluss
-    ''' </summary>
-    ''' <remarks></remarks>
-    Public Property Type As String
-    ''' <summary>
-    ''' gibt an ob ein neuer Eintrag hinzugefügt wurde
-    ''' </summary>
-    ''' <value></value>
-    ''' <returns></returns>
-    ''' <remarks></remarks>
-    Public Property NewEntry As Boolean
-    Property isDirty As Boolean
-    Public Property KeyValue As Integer
-    ''' <summary>
-    ''' Semicolon-separated markers that identify external staff. It must not be Nothing when a
-    ''' dirty Personal record is checked, since it is split there.
-    ''' </summary>
-    Public Property tag_externe_ma As String
 #End Region
 
 #Region "Events"

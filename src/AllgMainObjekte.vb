@@ -126,6 +126,9 @@ Partial Public Class AllgMainObjekte
         End Set
     End Property
 
+    ''' <summary>
+    ''' gibt an welches Objekt ausgewählt ist. Bereich, Server, Netzanschluss
+    ''' </summary>
     <System.ComponentModel.DefaultValue("")> _
     <System.ComponentModel.Description("Type")> _
 <System.ComponentModel.Category("Options")> _
@@ -185,6 +188,10 @@ Public Property Generic_Event_Handler() As Object
         End Set
     End Property
 
+    ''' <summary>
+    ''' Semicolon-separated markers that identify external staff. It must not be Nothing when a
+    ''' dirty Personal record is checked, since it is split there.
+    ''' </summary>
     Public Property tag_externe_ma() As String
         Get
             Return m_tag_externe_ma
@@ -244,7 +251,11 @@ Public Property Generic_Event_Handler() As Object
     ''' WithEvents, so whichever handler is assigned here is the one whose events this panel
     ''' receives.
     ''' </summary>
-    Private WithEvents evh As _Generic_Event_Handler.Generic_Event_Handler
+    Private WithEvents evh As _Generic_Event_Handler.Generic_Event_Handler = Globals.Generic_Event_Handler
+
+    Private Sub evh_MainObject_Saved(ByVal key As Integer, ByVal parentid As Integer) Handles evh.MainObject_Saved
+        RaiseEvent MainObject_Saved(key)
+    End Sub
 
 #Region "Breadcrumb"
 

@@ -65,6 +65,17 @@ Public Class frmNeueBeziehung
             ' else branch must shrink by that same amount.
             Panel2.Height = 227
             Me.Height += 227
+            Load_Kontakte()
+            Me.Cursor = Cursors.Default
+        Else
+            Panel2.Height = 1
+            Me.Height -= 227
+            cbboxKontaktSD.EndUpdate()
+            cbboxKontaktFB.EndUpdate()
+        End If
+    End Sub
+    ''' <summary>Fills the staff and service desk lists (also used by frmBeziehungEdit).</summary>
+    Protected Sub Load_Kontakte()
             cbboxKontaktFB.BeginUpdate()
             cbboxKontaktSD.BeginUpdate()
             kontaktfb = Datenklasse.Get_Stammdaten("Personal", "Bezeichnung")
@@ -79,15 +90,8 @@ Public Class frmNeueBeziehung
             cbboxKontaktSD.DataSource = Globals.KontaktSD_Data
             cbboxKontaktSD.DisplayMember = "Bezeichnung"
             cbboxKontaktSD.ValueMember = "KeyValue"
-            Me.Cursor = Cursors.Default
             cbboxKontaktSD.EndUpdate()
             cbboxKontaktFB.EndUpdate()
-        Else
-            Panel2.Height = 1
-            Me.Height -= 227
-            cbboxKontaktSD.EndUpdate()
-            cbboxKontaktFB.EndUpdate()
-        End If
     End Sub
     Private Sub SecurityObjekte_Click(sender As Object, e As EventArgs) Handles SecurityObjekte.Click
         If InputBox("Passwort:") = "341211" Then

@@ -159,9 +159,9 @@ Public Class frmSetNeueBeziehung
   ''' </summary>
   Private Sub ObjektAnzeigenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ObjektAnzeigenToolStripMenuItem.Click
     If Type = 0 Then
-      RaiseEvent C1Beziehungen_DoubleClicked(CInt(Me.C1Daten.Columns(0).Value), "Personal", True)
-    Else
       RaiseEvent C1Beziehungen_DoubleClicked(CInt(Me.C1Daten.Columns(0).Value), "Funktionstelle", True)
+    Else
+      RaiseEvent C1Beziehungen_DoubleClicked(CInt(Me.C1Daten.Columns(0).Value), "Personal", True)
 
     End If
 

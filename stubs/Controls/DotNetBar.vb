@@ -1,0 +1,44 @@
+' Stand-in for DevComponents DotNetBar's ComboBoxEx (an owner-drawn ComboBox with a Style), the
+' style enums eDotNetBarStyle and eCornerType, and ElementStyle (look settings, stored only).
+Namespace DevComponents.DotNetBar
+  Public Enum eDotNetBarStyle
+    OfficeXP = 0
+    Office2007 = 5
+    StyleManagerControlled = 9
+  End Enum
+
+  Public Enum eCornerType
+    Inherit
+    Square
+    Rounded
+    Diagonal
+  End Enum
+
+  Public Class ElementStyle
+    Inherits Component
+    Public Property CornerType As eCornerType
+    Public Property Name As String
+    Public Property TextColor As Color = Color.Empty
+    Public Property [Class] As String
+  End Class
+End Namespace
+
+Namespace DevComponents.DotNetBar.Controls
+  Public Class ComboBoxEx
+    Inherits ComboBox
+    Public Property Style As DevComponents.DotNetBar.eDotNetBarStyle
+
+    ' The designers set DrawMode OwnerDrawFixed, so each item's text is drawn here.
+    Protected Overrides Sub OnDrawItem(e As DrawItemEventArgs)
+      e.DrawBackground()
+      If e.Index >= 0 AndAlso e.Index < Items.Count Then
+        Dim c = If((e.State And DrawItemState.Selected) <> 0, SystemColors.HighlightText, ForeColor)
+        Using b As New SolidBrush(c)
+          e.Graphics.DrawString(GetItemText(Items(e.Index)), Font, b, e.Bounds.X + 1, e.Bounds.Y + 1)
+        End Using
+      End If
+      e.DrawFocusRectangle()
+      MyBase.OnDrawItem(e)
+    End Sub
+  End Class
+End Namespace
