@@ -10,7 +10,7 @@ Module Program
         TempPath = Path.Combine(Path.GetTempPath(), "AllgMainObjekte")
         Directory.CreateDirectory(TempPath)
         ConnectionFile = Path.Combine(TempPath, "connection.dat")
-        File.WriteAllText(ConnectionFile, _AllgMainObjekte.Crypto.EncryptText(args(0), _AllgMainObjekte.DB.DB_Connection.Password), Text.Encoding.GetEncoding(28591))
+        File.WriteAllText(ConnectionFile, _AllgMainObjekte.Crypto.EncryptText(args(0), _AllgMainObjekte.DB.DB_Connection.Password), _AllgMainObjekte.DB.DB_Connection.FileEncoding)
         AddHandler Handler.Object_Delete, AddressOf Object_Delete
         If args.Length > 3 Then
             Dim ctl As _AllgMainObjekte.AllgMainObjekte = NewControl(args(1), CInt(args(2)))
