@@ -8,7 +8,7 @@ Public Module Env
     Public WithEvents Handler As New _Generic_Event_Handler.Generic_Event_Handler
 
     ' Writes the encrypted connection file and shows the control on a form for Type and KeyValue.
-    Public Function Host(ByVal type As String, Optional ByVal key As Integer = 0) As AllgMainObjekte
+    Public Function Host(ByVal type As String, Optional ByVal key As Integer = -1) As AllgMainObjekte
         Directory.CreateDirectory(TempDir)
         Dim file = Path.Combine(TempDir, "connection.dat")
         IO.File.WriteAllText(file, Crypto.EncryptText(ConnectionString, DB.DB_Connection.Password), DB.DB_Connection.FileEncoding)
