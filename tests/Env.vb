@@ -10,6 +10,9 @@ Public Module Env
     ' Writes the encrypted connection file and shows the control on a form for Type and KeyValue.
     Public Function Host(ByVal type As String, Optional ByVal key As Integer = -1) As AllgMainObjekte
         Directory.CreateDirectory(TempDir)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            f.Close()
+        Next
         Dim file = Path.Combine(TempDir, "connection.dat")
         IO.File.WriteAllText(file, Crypto.EncryptText(ConnectionString, DB.DB_Connection.Password), DB.DB_Connection.FileEncoding)
         Dim frm As New Form With {.Width = 1100, .Height = 600}
@@ -51,19 +54,41 @@ Public Module Env
         tm.Start()
     End Sub
 
-    Public Sub AnswerMsg(ByVal result As DialogResult, Optional ByVal texts As List(Of String) = Nothing)
+    ' Notes the message box's text and presses its button of that name.
+    Public Sub AnswerMsg(ByVal button As String, ByVal texts As List(Of String))
         Answer(Of frmMsgBox)(Sub(m)
-                                 If texts IsNot Nothing Then texts.Add(m.txtmsg.Text)
-                                 m.DialogResult = result
+                                 texts.Add(m.txtmsg.Text)
+                                 CType(m.pnlButtons.Controls(button), Button).PerformClick()
                              End Sub)
     End Sub
 
-    Public Function Query(ByVal sql As String) As DataTable
+    ' Runs sql with the values as parameters @p0, @p1, ...
+    Public Function Query(ByVal sql As String, ByVal ParamArray values() As Object) As DataTable
         Dim dt As New DataTable
         Using a As New SqlClient.SqlDataAdapter(sql, ConnectionString)
+            For i = 0 To values.Length - 1
+                a.SelectCommand.Parameters.AddWithValue("@p" & i, values(i))
+            Next
             a.Fill(dt)
         End Using
         Return dt
+    End Function
+
+    ' A relation row of a relation class between ObjektNr1 and ObjektNr2.
+    Public Function Relate(ByVal cls As String, ByVal nr1 As Integer, ByVal nr2 As Integer) As Integer
+        Dim r As Object = Nothing
+        Call New _DataClass.DataClass().CreateNew("_DataClass.db." & cls, r)
+        Relate = r.add_new()
+        r.set_ObjektNr1(nr1)
+        r.set_ObjektNr2(nr2)
+        r.save_data()
+    End Function
+
+    ' The grid row of a relation, made current.
+    Public Function RowOf(ByVal grid As C1.Win.C1TrueDBGrid.C1TrueDBGrid, ByVal id As Integer) As Integer
+        Dim dt = CType(grid.DataSource, DataTable)
+        RowOf = dt.Rows.IndexOf(dt.Select("id = " & id)(0))
+        grid.Bookmark = RowOf
     End Function
 
     Private Sub Handler_MainObject_Saved(ByVal key As Integer, ByVal parentid As Integer) Handles Handler.MainObject_Saved

@@ -54,7 +54,7 @@ Public Class MySecurity
 
     ''' <summary>Saves a picture of the control as TmpFilepath\Formname.png (copied from the screen).</summary>
     Public Sub Print_Screen(ctrl As Control)
-        Dim r As Rectangle = ctrl.RectangleToScreen(ctrl.ClientRectangle)
+        Dim r As Rectangle = Rectangle.Intersect(ctrl.RectangleToScreen(ctrl.ClientRectangle), Screen.FromControl(ctrl).Bounds)
         Using bmp As New Bitmap(Math.Max(r.Width, 1), Math.Max(r.Height, 1))
             Using g As Graphics = Graphics.FromImage(bmp)
                 g.CopyFromScreen(r.Location, Point.Empty, bmp.Size)
