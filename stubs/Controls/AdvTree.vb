@@ -132,18 +132,12 @@ Namespace DevComponents.AdvTree
       Return If(y >= 2 AndAlso i < l.Count, l(i), Nothing)
     End Function
 
-    ' A click selects the node under the pointer; a double click also expands or collapses it.
+    ' A click selects the node under the pointer.
     Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
       Focus()
       Dim n = NodeAt(e.Y)
       If n IsNot Nothing Then SelectedNodes.Clear() : SelectedNodes.Add(n)
       MyBase.OnMouseDown(e)
-    End Sub
-
-    Protected Overrides Sub OnMouseDoubleClick(e As MouseEventArgs)
-      Dim n = NodeAt(e.Y)
-      If n IsNot Nothing Then n.Expanded = Not n.Expanded
-      MyBase.OnMouseDoubleClick(e)
     End Sub
   End Class
 End Namespace

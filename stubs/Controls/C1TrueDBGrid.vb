@@ -188,7 +188,7 @@ Namespace C1.Win.C1TrueDBGrid
       Me.owner = owner
     End Sub
 
-    Public Function ToList() As List(Of Integer)
+    Friend Function ToList() As List(Of Integer)
       Dim l As New List(Of Integer)
       For Each r As DataGridViewRow In owner.Grid.SelectedRows : l.Add(r.Index) : Next
       l.Sort()
