@@ -32,8 +32,14 @@ Public Class ControlTests
         Assert.Equal({"Externe Mitarbeiter benötigen einen verantwortlichen Mitarbeiter."}, texts)
         Assert.Equal("Muster", Query("SELECT Bezeichnung FROM Personal WHERE Keyvalue = @p0", key).Rows(0)(0))
         ctl.cbboxVerantwTKBMA.SelectedValue = boss
+        ctl.cbboxHauptnutzer.SelectedValue = boss
         ctl.TSBtnSave.PerformClick()
         Assert.Equal({"Extern Muster", boss.ToString}, Query("SELECT Bezeichnung, VerantwTKBMA FROM Personal WHERE Keyvalue = @p0", key).Rows(0).ItemArray)
+        ctl = Host("Personal", key)
+        Assert.Equal({"Chef", "Chef"}, {ctl.cbboxVerantwTKBMA.Text, ctl.cbboxHauptnutzer.Text})
+        ctl.txtBeschreibung.Text = "geändert"
+        ctl.TSBtnSave.PerformClick()
+        Assert.Equal({"geändert", boss.ToString, boss.ToString}, Query("SELECT Beschreibung, VerantwTKBMA, Hauptnutzer FROM Personal WHERE Keyvalue = @p0", key).Rows(0).ItemArray)
     End Sub
 
     <Fact>
@@ -135,6 +141,8 @@ Public Class ControlTests
         grid.SelectedRows.Clear()
         grid.SelectedRows.Add(0)
         grid.SelectedRows.Add(1)
+        Dim view = CType(grid.Controls(0), DataGridView)
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(view, {New MouseEventArgs(MouseButtons.Right, 1, 80, view.GetRowDisplayRectangle(1, False).Y + 5, 0)})
         ctl.Beziehungen1.LoeschenToolStripMenuItem.PerformClick()
         Assert.Equal({"Soll der Eintrag gelöscht werden?", "Sollen die markierten Beziehungen gelöscht werden?"}, texts)
         Assert.Equal(0, Query("SELECT Keyvalue FROM Personal_FunktionStelle WHERE ObjektNr1 = @p0", p).Rows.Count)

@@ -4,7 +4,7 @@ Namespace C1.Win.C1TrueDBGrid
   Public Class C1TrueDBGrid
     Inherits Control
     Implements ISupportInitialize
-    Friend ReadOnly Grid As New DataGridView
+    Friend ReadOnly Grid As New GridView
     Friend ReadOnly Widths As New Dictionary(Of Integer, Integer)
     Private _source As Object, _member As String = ""
     Public ReadOnly Property Columns As C1DataColumnCollection
@@ -123,6 +123,19 @@ Namespace C1.Win.C1TrueDBGrid
     Protected Overrides Sub OnContextMenuStripChanged(e As EventArgs)
       Grid.ContextMenuStrip = ContextMenuStrip
       MyBase.OnContextMenuStripChanged(e)
+    End Sub
+  End Class
+
+  ' A right click on a selected row leaves the selected rows as they are, as in C1TrueDBGrid;
+  ' Mono's DataGridView selects the clicked row alone (after raising MouseDown).
+  Friend Class GridView
+    Inherits DataGridView
+
+    Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+      Dim r = HitTest(e.X, e.Y).RowIndex
+      Dim keep = If(e.Button = MouseButtons.Right AndAlso r >= 0 AndAlso Rows(r).Selected, SelectedRows.Cast(Of DataGridViewRow).ToList(), Nothing)
+      MyBase.OnMouseDown(e)
+      If keep IsNot Nothing Then keep.ForEach(Sub(row) row.Selected = True)
     End Sub
   End Class
 

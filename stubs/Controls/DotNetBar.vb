@@ -28,6 +28,21 @@ Namespace DevComponents.DotNetBar.Controls
     Inherits ComboBox
     Public Property Style As DevComponents.DotNetBar.eDotNetBarStyle
 
+    ' A value in another type than the value column (text "1" for key 1) selects that row, as on
+    ' .NET; Mono's ComboBox compares it unconverted and selects nothing.
+    Public Shadows Property SelectedValue As Object
+      Get
+        Return MyBase.SelectedValue
+      End Get
+      Set(value As Object)
+        MyBase.SelectedValue = value
+        If SelectedIndex >= 0 OrElse value Is Nothing OrElse ValueMember = "" Then Return
+        For i = 0 To Items.Count - 1
+          If Convert.ToString(FilterItemOnProperty(Items(i), ValueMember)) = Convert.ToString(value) Then SelectedIndex = i : Return
+        Next
+      End Set
+    End Property
+
     ' The designers set DrawMode OwnerDrawFixed, so each item's text is drawn here.
     Protected Overrides Sub OnDrawItem(e As DrawItemEventArgs)
       e.DrawBackground()
