@@ -327,6 +327,7 @@ Partial Class AllgMainObjekte
         'txtPrimaryKey
         '
         Me.txtPrimaryKey.ContextMenuStrip = Me.ctxMenuAktiv
+        Me.txtPrimaryKey.ContextMenu = Nothing ' Mono's TextBox shows its own edit menu instead of ContextMenuStrip unless this is cleared
         Me.txtPrimaryKey.Location = New System.Drawing.Point(397, 139)
         Me.txtPrimaryKey.Name = "txtPrimaryKey"
         Me.txtPrimaryKey.ReadOnly = True

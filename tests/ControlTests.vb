@@ -177,6 +177,27 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Public Sub A_temporary_permission_belongs_to_one_relation_of_all_kinds()
+        Query("DELETE FROM Personal_FunktionStelle; DELETE FROM Personal_Berechtigung; DELETE FROM Temporaer_Berechtigung")
+        Dim f = NewRecord(Host("Funktionstelle"), "Stelle Z"), b = NewRecord(Host("Berechtigung"), "Recht Z")
+        Dim ctl = Host("Personal")
+        NewRecord(ctl, "Person Z")
+        Answer(Of frmNeueBeziehung)(Sub(d)
+                                        d.cbTemporaer.Checked = True
+                                        d.TextBox1.Text = "befristet"
+                                        d.btnOK.PerformClick()
+                                    End Sub)
+        ctl.Add_New_Beziehung(f, _DataClass.DataClass.Struktur_Selectiontype.Funktionen, "Stelle Z", "_DataClass.db.Personal_FunktionStelle", True)
+        Answer(Of frmNeueBeziehung)(Sub(d) d.btnOK.PerformClick())
+        ctl.Add_New_Beziehung(b, _DataClass.DataClass.Struktur_Selectiontype.Projekt, "Recht Z", "_DataClass.db.Personal_Berechtigung", True)
+        Dim rf = CInt(Query("SELECT Keyvalue FROM Personal_FunktionStelle WHERE ObjektNr2 = @p0", f).Rows(0)(0))
+        Dim rb = CInt(Query("SELECT Keyvalue FROM Personal_Berechtigung WHERE ObjektNr2 = @p0", b).Rows(0)(0))
+        Assert.NotEqual(rf, rb)
+        Assert.Equal(1, New _DataClass.DataClass().Get_Temporaer_Berechtigung(rf).Rows.Count)
+        Assert.Equal(0, New _DataClass.DataClass().Get_Temporaer_Berechtigung(rb).Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub Update_Beziehung_copies_or_moves_the_selected_relations()
         Dim pl = NewRecord(Host("Plattform"), "Plattform U")
         Dim pc = Host("Personal")

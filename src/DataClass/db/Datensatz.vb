@@ -29,6 +29,13 @@ Namespace Global._DataClass.db
             End Get
         End Property
 
+        ''' <summary>The rows whose largest Keyvalue Add_New counts on: this table's.</summary>
+        Protected Overridable ReadOnly Property Schluesselquelle As String
+            Get
+                Return Tabelle
+            End Get
+        End Property
+
         Private Function Felder() As PropertyInfo()
             Return Me.GetType().GetProperties(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).Where(Function(p) p.PropertyType.Namespace = "System.Data.SqlTypes").ToArray()
         End Function
@@ -87,7 +94,7 @@ Namespace Global._DataClass.db
             daerstellt_am = DateTime.Now
             damutiert_am = daerstellt_am
             iMutierer = DataClass.AktMitarbeiternr
-            m_iKeyValue = CInt(DBHelper.Scalar("SELECT COALESCE(MAX(Keyvalue), 0) + 1 FROM " & Tabelle))
+            m_iKeyValue = CInt(DBHelper.Scalar("SELECT COALESCE(MAX(Keyvalue), 0) + 1 FROM " & Schluesselquelle))
             Dim s As String() = Felder().Select(AddressOf Spalte).ToArray()
             DBHelper.Exec("INSERT INTO " & Tabelle & " (Keyvalue, " & String.Join(", ", s) & ") VALUES (@Keyvalue, @" & String.Join(", @", s) & ")", Parameter())
             Return m_iKeyValue
@@ -195,6 +202,16 @@ Namespace Global._DataClass.db
         Protected Property iObjektNr1 As SqlInt32
         Protected Property iObjektNr2 As SqlInt32
         Public Property ibeziehungstypnr As SqlInt32
+
+        ''' <summary>
+        ''' One key sequence over every relation table: a temporary permission, found by the
+        ''' relation key alone, belongs to exactly one relation.
+        ''' </summary>
+        Protected Overrides ReadOnly Property Schluesselquelle As String
+            Get
+                Return "(" & String.Join(" UNION ALL ", GetType(BeziehungObjekt).Assembly.GetTypes().Where(Function(t) t.IsSubclassOf(GetType(BeziehungObjekt))).Select(Function(t) "SELECT Keyvalue FROM " & t.Name)) & ") AS Beziehungen"
+            End Get
+        End Property
 
         ''' <summary>Sets the field only; save_data writes it.</summary>
         Public Sub Set_ObjektNr1(ByVal value As Integer)
