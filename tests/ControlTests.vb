@@ -182,19 +182,30 @@ Public Class ControlTests
         Dim f = NewRecord(Host("Funktionstelle"), "Stelle Z"), b = NewRecord(Host("Berechtigung"), "Recht Z")
         Dim ctl = Host("Personal")
         NewRecord(ctl, "Person Z")
+        Answer(Of frmNeueBeziehung)(Sub(d) d.btnOK.PerformClick())
+        ctl.Add_New_Beziehung(b, _DataClass.DataClass.Struktur_Selectiontype.Projekt, "Recht Z", "_DataClass.db.Personal_Berechtigung", True)
         Answer(Of frmNeueBeziehung)(Sub(d)
                                         d.cbTemporaer.Checked = True
                                         d.TextBox1.Text = "befristet"
                                         d.btnOK.PerformClick()
                                     End Sub)
         ctl.Add_New_Beziehung(f, _DataClass.DataClass.Struktur_Selectiontype.Funktionen, "Stelle Z", "_DataClass.db.Personal_FunktionStelle", True)
-        Answer(Of frmNeueBeziehung)(Sub(d) d.btnOK.PerformClick())
-        ctl.Add_New_Beziehung(b, _DataClass.DataClass.Struktur_Selectiontype.Projekt, "Recht Z", "_DataClass.db.Personal_Berechtigung", True)
-        Dim rf = CInt(Query("SELECT Keyvalue FROM Personal_FunktionStelle WHERE ObjektNr2 = @p0", f).Rows(0)(0))
+        Dim sql = "SELECT Keyvalue FROM Personal_FunktionStelle WHERE ObjektNr2 = @p0"
+        Dim rf = CInt(Query(sql, f).Rows(0)(0))
         Dim rb = CInt(Query("SELECT Keyvalue FROM Personal_Berechtigung WHERE ObjektNr2 = @p0", b).Rows(0)(0))
         Assert.NotEqual(rf, rb)
         Assert.Equal(1, New _DataClass.DataClass().Get_Temporaer_Berechtigung(rf).Rows.Count)
         Assert.Equal(0, New _DataClass.DataClass().Get_Temporaer_Berechtigung(rb).Rows.Count)
+        ' The newest relation, deleted in the relations list, leaves its temporary permission behind.
+        AnswerMsg("btnYes", New List(Of String))
+        RowOf(ctl.Beziehungen1.C1Beziehungen, rf)
+        ctl.Beziehungen1.LoeschenToolStripMenuItem.PerformClick()
+        Assert.Equal(0, Query(sql, f).Rows.Count)
+        Answer(Of frmNeueBeziehung)(Sub(d) d.btnOK.PerformClick())
+        ctl.Add_New_Beziehung(f, _DataClass.DataClass.Struktur_Selectiontype.Funktionen, "Stelle Z", "_DataClass.db.Personal_FunktionStelle", True)
+        Dim rn = CInt(Query(sql, f).Rows(0)(0))
+        Assert.NotEqual(rf, rn)
+        Assert.Equal(0, New _DataClass.DataClass().Get_Temporaer_Berechtigung(rn).Rows.Count)
     End Sub
 
     <Fact>

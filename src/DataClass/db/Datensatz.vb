@@ -204,12 +204,13 @@ Namespace Global._DataClass.db
         Public Property ibeziehungstypnr As SqlInt32
 
         ''' <summary>
-        ''' One key sequence over every relation table: a temporary permission, found by the
-        ''' relation key alone, belongs to exactly one relation.
+        ''' One key sequence over every relation table and the relation keys that temporary
+        ''' permissions still name: a temporary permission, found by the relation key alone,
+        ''' belongs to exactly one relation, even after its relation was deleted.
         ''' </summary>
         Protected Overrides ReadOnly Property Schluesselquelle As String
             Get
-                Return "(" & String.Join(" UNION ALL ", GetType(BeziehungObjekt).Assembly.GetTypes().Where(Function(t) t.IsSubclassOf(GetType(BeziehungObjekt))).Select(Function(t) "SELECT Keyvalue FROM " & t.Name)) & ") AS Beziehungen"
+                Return "(" & String.Join(" UNION ALL ", GetType(BeziehungObjekt).Assembly.GetTypes().Where(Function(t) t.IsSubclassOf(GetType(BeziehungObjekt))).Select(Function(t) "SELECT Keyvalue FROM " & t.Name)) & " UNION ALL SELECT Beziehungnr FROM Temporaer_Berechtigung) AS Beziehungen"
             End Get
         End Property
 
