@@ -41,7 +41,8 @@ Partial Public Class AllgMainObjekte
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
     End Sub
     ''' <summary>
-    ''' Attaches ChangesMade to every named control found below the form, at any depth.
+    ''' Attaches ChangesMade to every named control found below the form, at any depth, once: a
+    ''' handler from an earlier call is removed before it is attached again.
     ''' </summary>
     Private Sub AddChanges(ByVal Container As Control)
         Dim L As New List(Of Control)
@@ -52,22 +53,27 @@ Partial Public Class AllgMainObjekte
 
             If TypeOf ctl Is TextBox Then
                 Dim Cctl As TextBox = ctl
+                RemoveHandler Cctl.TextChanged, Ch
                 AddHandler Cctl.TextChanged, Ch
             End If
             If TypeOf ctl Is MaskedTextBox Then
                 Dim Cctl As MaskedTextBox = ctl
+                RemoveHandler Cctl.TextChanged, Ch
                 AddHandler Cctl.TextChanged, Ch
             End If
             If TypeOf ctl Is ComboBox Then
                 Dim Cctl As ComboBox = ctl
+                RemoveHandler Cctl.SelectedValueChanged, Ch
                 AddHandler Cctl.SelectedValueChanged, Ch
             End If
             If TypeOf ctl Is NumericUpDown Then
                 Dim Cctl As NumericUpDown = ctl
+                RemoveHandler Cctl.ValueChanged, Ch
                 AddHandler Cctl.ValueChanged, Ch
             End If
             If TypeOf ctl Is RichTextBox Then
                 Dim Cctl As RichTextBox = ctl
+                RemoveHandler Cctl.TextChanged, Ch
                 AddHandler Cctl.TextChanged, Ch
             End If
             If TypeOf ctl Is CheckBox Then
@@ -79,6 +85,7 @@ Partial Public Class AllgMainObjekte
                 Else
                     If ctl.Name <> "cboxNurAktive" Then
                         Dim Cctl As CheckBox = ctl
+                        RemoveHandler Cctl.CheckedChanged, Ch
                         AddHandler Cctl.CheckedChanged, Ch
                     End If
                 End If
@@ -89,6 +96,7 @@ Partial Public Class AllgMainObjekte
                 Dim Cctl As CheckedListBox = ctl
                 ' ItemCheck fires before the check state changes. This only matters if the handler
                 ' reads the state, and ChangesMade does not.
+                RemoveHandler Cctl.ItemCheck, AddressOf ChecketListBoxChange
                 AddHandler Cctl.ItemCheck, AddressOf ChecketListBoxChange
             End If
 
@@ -398,12 +406,12 @@ Partial Public Class AllgMainObjekte
 
             End Select
             ' All common fields share one Try. A failure on one field leaves the fields after it
-            ' unset, without any message.
+            ' unset, without any message. A date that is not stored shows blank.
             Try
                 txtBezeichnung.Text = DBObject.sbezeichnung.Value
                 txtBeschreibung.Text = DBObject.sbeschreibung.Value
-                txtErstelltam.Text = DBObject.daerstellt_am.Value
-                txtMutiertam.Text = DBObject.damutiert_am.Value
+                txtErstelltam.Text = If(DBObject.daerstellt_am.IsNull, "", DBObject.daerstellt_am.Value)
+                txtMutiertam.Text = If(DBObject.damutiert_am.IsNull, "", DBObject.damutiert_am.Value)
                 cbAktiv.Checked = (DBObject.baktiv.Value = True)
                 txtMutierer.Text = DBObject.MutiererText
                 txtSequenz.Value = DBObject.isequenz.value

@@ -92,9 +92,9 @@ Partial Public Class AllgMainObjekte
         End If
         Dim pid As Integer = DBObject.iparentid.value
 
-        ' The current record's KeyValue becomes the parent id of the new entry, and the current
+        ' The current record's parent id becomes the parent id of the new entry, and the current
         ' sequence value is carried over.
-        Add_New(KeyValue, txtSequenz.Value)
+        Add_New(pid, txtSequenz.Value)
         Try
             Dim dwerte As New DataTable
             If Type = "Berechtigung" Or Type = "Plattform" Or Type = "Server" Then
@@ -103,9 +103,9 @@ Partial Public Class AllgMainObjekte
                 cbboxVerwaltungDurch.SelectedValue = dwerte.Rows(0)(1)
                 cbboxVerwaltungMit.SelectedValue = dwerte.Rows(0)(0)
             End If
-            evh.Fire_Update_Treesearch(Me.ParentForm)
         Catch
         End Try
+        evh.Fire_Update_Treesearch(Me.ParentForm)
 
 
     End Sub
@@ -218,6 +218,7 @@ Partial Public Class AllgMainObjekte
         frm.ShowDialog()
         ' Abort leaves without creating any relation.
         If frm.DialogResult = DialogResult.Abort Then
+            frm.Dispose()
             Exit Function
         End If
         'SourceID abrufen
@@ -266,6 +267,7 @@ Partial Public Class AllgMainObjekte
             If DBObjektname = "_DataClass.db.Personal_Plattform" Then Datenklasse.Update_Temporaer_Berechtigung(frm.TextBox1.Text, frm.TextBox2.Text, frm.TextBox3.Text, frm.TextBox4.Text, frm.DateTimePicker1.Value, tempID, 2, frm.cbboxKontaktFB.SelectedValue, frm.cbboxKontaktSD.SelectedValue)
 
         End If
+        frm.Dispose()
 
         Refresh_Beziehungen(Customobject.Get_KeyValue)
             evh.Fire_MainObject_Saved(KeyValue, DBObject.iparentid.value)

@@ -178,11 +178,10 @@ Partial Public Class AllgMainObjekte
             If Temporaer_Daten.Rows.Count > 0 Then
                 form.Panel2.Height = 227
                 Temporaer_Data_Exists = True
-                form.TextBox1.Text = Temporaer_Daten.Rows(0)("Beschreibung")
-                form.TextBox2.Text = Temporaer_Daten.Rows(0)("Unterlagen")
-                form.TextBox3.Text = Temporaer_Daten.Rows(0)("Bearbeiter_Isi")
-                ' ToString turns a DBNull contact into an empty string. The three fields above are
-                ' assigned without that conversion.
+                ' ToString turns a DBNull text into an empty string.
+                form.TextBox1.Text = Temporaer_Daten.Rows(0)("Beschreibung").ToString
+                form.TextBox2.Text = Temporaer_Daten.Rows(0)("Unterlagen").ToString
+                form.TextBox3.Text = Temporaer_Daten.Rows(0)("Bearbeiter_Isi").ToString
                 form.TextBox4.Text = Temporaer_Daten.Rows(0)("Kontaktperson_FB").ToString
                 ' A missing or DBNull contact id cannot be assigned, so the form gets 0 instead.
                 Try
@@ -196,7 +195,8 @@ Partial Public Class AllgMainObjekte
                     form.KontaktidSD = 0
                 End Try
 
-                form.DateTimePicker1.Value = Temporaer_Daten.Rows(0)("termin")
+                ' Without a stored date the picker keeps its own.
+                If Not IsDBNull(Temporaer_Daten.Rows(0)("termin")) Then form.DateTimePicker1.Value = Temporaer_Daten.Rows(0)("termin")
             Else
                 form.Panel2.Height = 1
                 form.Height = CInt(form.Height) - 227
@@ -218,6 +218,7 @@ Partial Public Class AllgMainObjekte
                 ' unchanged.
                 If Temporaer_Data_Exists And form.cbAktiv.Checked Then Datenklasse.Update_Temporaer_Berechtigung(form.TextBox1.Text, form.TextBox2.Text, form.TextBox3.Text, form.TextBox4.Text, form.DateTimePicker1.Value, Keyvalue, 0, form.cbboxKontaktFB.SelectedValue, form.cbboxKontaktSD.SelectedValue)
             End If
+            form.Dispose()
 
             BeziehungObject.dispose()
 

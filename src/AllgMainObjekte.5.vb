@@ -69,7 +69,7 @@ Partial Public Class AllgMainObjekte
                             o.save_data()
 
                         End If
-
+                        o.dispose()
 
                     Else
                         If movecopy = 1 Then

@@ -115,11 +115,11 @@ Partial Public Class AllgMainObjekte
     <System.ComponentModel.DefaultValue("_AllgMainObjekte.db.Personal_Funktionstelle")> _
   <System.ComponentModel.Description("TargetObject")> _
 <System.ComponentModel.Category("Options")> _
-    Public Property TargetObjekt() As Integer
+    Public Property TargetObjekt() As String
         Get
             Return m_TargetObjekt
         End Get
-        Set(ByVal value As Integer)
+        Set(ByVal value As String)
             If m_TargetObjekt <> value Then
                 m_TargetObjekt = value
             End If

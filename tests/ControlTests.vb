@@ -56,12 +56,14 @@ Public Class ControlTests
     End Sub
 
     <Fact>
-    Public Sub New_asks_to_save_and_creates_a_child_with_the_parents_administration_values()
+    Public Sub New_asks_to_save_and_creates_an_entry_on_the_same_level_with_the_parents_administration_values()
         Dim ctl = Host("Berechtigung")
         Dim parent = NewRecord(ctl, "Eltern")
         ctl.cbboxVerwaltungMit.SelectedValue = 2
         ctl.cbboxVerwaltungDurch.SelectedValue = 3
         ctl.TSBtnSave.PerformClick()
+        ctl.Add_Entry(parent)
+        Dim shown = ctl.KeyValue
         ctl.txtBeschreibung.Text = "ungespeichert"
         Dim texts As New List(Of String)
         AnswerMsg("btnno", texts)
@@ -69,12 +71,12 @@ Public Class ControlTests
         ctl.TSBtnAddNew.PerformClick()
         Assert.Equal({"Sollen die Änderungen gespeichert werden?"}, texts)
         Dim child = ctl.KeyValue
-        Assert.NotEqual(parent, child)
+        Assert.NotEqual(shown, child)
         Assert.Equal(parent, CInt(Query("SELECT Parentid FROM Berechtigung WHERE Keyvalue = @p0", child).Rows(0)(0)))
         Assert.Equal(2, CInt(ctl.cbboxVerwaltungMit.SelectedValue))
         Assert.Equal(3, CInt(ctl.cbboxVerwaltungDurch.SelectedValue))
         Assert.Contains("MainObject_Created " & child & " " & parent, Events)
-        Assert.Equal("", Query("SELECT Beschreibung FROM Berechtigung WHERE Keyvalue = @p0", parent).Rows(0)(0))
+        Assert.Equal("", Query("SELECT Beschreibung FROM Berechtigung WHERE Keyvalue = @p0", shown).Rows(0)(0))
         ctl.isDirty = False
         Assert.Equal(0, Query("SELECT Keyvalue FROM Berechtigung WHERE Keyvalue = @p0", child).Rows.Count)
     End Sub
@@ -85,7 +87,7 @@ Public Class ControlTests
         Dim parent = NewRecord(ctl, "Eltern-Server")
         ctl.cbboxVerwaltungMit.SelectedValue = 1
         ctl.TSBtnSave.PerformClick()
-        Dim child = NewRecord(ctl, "Kind-Server")
+        ctl.Add_Entry(parent)
         Assert.Equal(Color.Black, ctl.lblVerwaltungMit.ForeColor)
         ctl.cbboxVerwaltungMit.SelectedValue = 3
         Assert.Equal(Color.Red, ctl.lblVerwaltungMit.ForeColor)
@@ -132,6 +134,15 @@ Public Class ControlTests
         Assert.Equal("befristet Person R", opened(1))
         Assert.Equal("bearbeitet", Query("SELECT Beschreibung FROM Personal_FunktionStelle WHERE Keyvalue = @p0", r1).Rows(0)(0))
         Assert.Equal("verlängert", Query("SELECT Beschreibung FROM Temporaer_Berechtigung WHERE Beziehungnr = @p0", r1).Rows(0)(0))
+        ' A temporary permission with nothing but its relation stored opens with empty fields.
+        Query("INSERT INTO Temporaer_Berechtigung (Keyvalue, Beziehungnr, Art) SELECT COALESCE(MAX(Keyvalue), 0) + 1, @p0, 0 FROM Temporaer_Berechtigung", r2)
+        Answer(Of frmBeziehungEdit)(Sub(d)
+                                        opened.Add("[" & d.TextBox1.Text & d.TextBox3.Text & "]")
+                                        d.btnCancel.PerformClick()
+                                    End Sub)
+        RowOf(grid, r2)
+        ctl.Beziehungen1.BearbeitenToolStripMenuItem.PerformClick()
+        Assert.Equal("[]", opened(2))
 
         Dim texts As New List(Of String)
         AnswerMsg("btnYes", texts)

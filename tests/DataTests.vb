@@ -7,7 +7,9 @@ Public Class DataTests
     Public Sub Connect_reads_object_types_and_relation_rules()
         _AllgMainObjekte.Globals.Objekt = New DataTable
         _AllgMainObjekte.Globals.Objekt_Beziehung = New DataTable
-        Host("Personal")
+        Dim ctl = Host("Personal")
+        ctl.TargetObjekt = "_AllgMainObjekte.db.Personal_Funktionstelle"
+        Assert.Equal("_AllgMainObjekte.db.Personal_Funktionstelle", ctl.TargetObjekt)
         Assert.Equal(ConnectionString, _AllgMainObjekte.Globals.sConnectionString)
         Assert.Equal({"Berechtigung", "Funktionstelle", "Personal", "Plattform", "Server"},
                      _AllgMainObjekte.Globals.Objekt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Bezeichnung"))).ToArray())
@@ -16,7 +18,9 @@ Public Class DataTests
 
     <Fact>
     Public Sub Show_record_loads_common_and_person_fields_title_report_button()
-        Dim key = NewRecord(Host("Personal"), "Show Person")
+        Dim pc = Host("Personal")
+        Dim key = NewRecord(pc, "Show Person"), undated = NewRecord(pc, "Ohne Datum")
+        Query("UPDATE Personal SET Erstellt_am = NULL, Sequenz = 4 WHERE Keyvalue = @p0", undated)
         Dim ctl = Host("Personal", key)
         Assert.True(ctl.GroupBox2.Visible)
         Assert.Equal("Show Person", ctl.txtBezeichnung.Text)
@@ -28,6 +32,9 @@ Public Class DataTests
         Assert.True(ctl.cbboxHauptnutzer.Items.Count > 0)
         Assert.True(ctl.TSBtnSave.Enabled)
         Assert.False(ctl.isDirty)
+        ' A record without a creation date shows its own fields, none left from the record before.
+        ctl.KeyValue = undated
+        Assert.Equal({"", "4"}, {ctl.txtErstelltam.Text, ctl.txtSequenz.Value.ToString})
     End Sub
 
     ' Each selection type shows its own fields: 1 function fields (CID read-only), 0/3/4 administration lists.
@@ -52,7 +59,7 @@ Public Class DataTests
         Assert.True(ctl.GroupBox2.Visible)
         Assert.Equal("", ctl.txtBezeichnung.Text)
         Dim key = NewRecord(ctl, "Server unter unbekannt")
-        Assert.Equal(987654, CInt(Query("SELECT Parentid FROM Server WHERE Keyvalue = " & key).Rows(0)(0)))
+        Assert.Equal(0, CInt(Query("SELECT Parentid FROM Server WHERE Keyvalue = " & key).Rows(0)(0)))
     End Sub
 
     <Fact>

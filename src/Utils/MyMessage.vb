@@ -30,7 +30,7 @@ Public Class MyMessage
 
     Public Function show_standardmessage(i As Integer, typ As MsgBoxStyle) As Integer
 
-        ShowMyDialog(Get_Meldungstext(i), typ, MsgBoxStyle.OkOnly)
+        Return ShowMyDialog(Get_Meldungstext(i), typ, MsgBoxStyle.OkOnly)
 
     End Function
 
@@ -89,7 +89,7 @@ Public Class MyMessage
 
         Select Case Buttons
             Case MsgBoxStyle.OkCancel
-                tmpMsg.btnYes.Visible = True
+                tmpMsg.btnOK.Visible = True
                 tmpMsg.btnAbbruch.Visible = True
             Case MsgBoxStyle.YesNo
                 tmpMsg.btnYes.Visible = True
@@ -129,7 +129,10 @@ Public Class MyMessage
                 i = MsgBoxResult.No
             Case DialogResult.Yes
                 i = MsgBoxResult.Yes
+            Case DialogResult.OK
+                i = MsgBoxResult.Ok
         End Select
+        tmpMsg.Dispose()
         Return i
 
     End Function
