@@ -111,7 +111,7 @@ Partial Public Class AllgMainObjekte
 
     End Function
 
-    Private Sub ToolStripButton4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TSBtnSetSecurityObject.Click
+    Private Sub TSBtnSetSecurityObject_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TSBtnSetSecurityObject.Click
         Dim pw As String
         pw = InputBox("Passwort:")
         If pw <> "<SECURITY_PASSWORD>" Then Exit Sub
@@ -137,7 +137,7 @@ Partial Public Class AllgMainObjekte
         cbAktiv.Left = txtMutierer.Left
     End Sub
 
-    Private Sub ToolStripButton1_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbtnReport.Click
+    Private Sub tsbtnReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbtnReport.Click
 
         Dim rep As DataRow
         For Each rep In Globals.Objekt.Rows
@@ -224,7 +224,7 @@ Partial Public Class AllgMainObjekte
 
     End Sub
 
-    Private Sub ToolStripButton1_Click_2(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbtnCopy2.Click
+    Private Sub tsbtnCopy2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbtnCopy2.Click
         Select Case Datenklasse.Get_Selectiontype(Me.Type)
             Case _DataClass.DataClass.Struktur_Selectiontype.Funktionen
                 Dim param As String
@@ -364,20 +364,20 @@ Partial Public Class AllgMainObjekte
                 root.Get_Data(RootElement)
                 Dim rootverwaltungdurch As Integer = root.Get_Verwaltung_Durch()
                 Dim rootverwaltungmit As Integer = root.Get_Verwaltung_mit()
-                Dim rootdateneigentümer As Integer = root.Get_Dateneigentuemer()
+                Dim rootdateneigentuemer As Integer = root.Get_Dateneigentuemer()
                 For Each DestinationElement In li
-                    Dim destverwaltungdurch, destverwaltungmit, destdateneigentueemer As Integer
+                    Dim destverwaltungdurch, destverwaltungmit, destdateneigentuemer As Integer
                     ' This overwrites the loaded root record, so only the values captured above
                     ' still hold the root's data.
                     root.Get_Data(CInt(DestinationElement))
                     destverwaltungdurch = root.Get_Verwaltung_Durch()
                     destverwaltungmit = root.Get_Verwaltung_mit()
-                    destdateneigentueemer = root.Get_Dateneigentuemer()
+                    destdateneigentuemer = root.Get_Dateneigentuemer()
                     ' Each setter receives the root value together with the destination's current
                     ' value.
                     root.Set_Verwaltung_Durch(rootverwaltungdurch, destverwaltungdurch)
                     root.Set_Verwaltung_mit(rootverwaltungmit, destverwaltungmit)
-                    root.Set_Dateneigentuemer(rootdateneigentümer, destdateneigentueemer)
+                    root.Set_Dateneigentuemer(rootdateneigentuemer, destdateneigentuemer)
                 Next
 
             Case "PLATTFORM"
@@ -385,16 +385,16 @@ Partial Public Class AllgMainObjekte
                 root.Get_Data(RootElement)
                 Dim rootverwaltungdurch As Integer = root.Get_Verwaltung_Durch()
                 Dim rootverwaltungmit As Integer = root.Get_Verwaltung_mit()
-                Dim rootdateneigentümer As Integer = root.Get_Dateneigentuemer()
+                Dim rootdateneigentuemer As Integer = root.Get_Dateneigentuemer()
                 For Each DestinationElement In li
-                    Dim destverwaltungdurch, destverwaltungmit, destdateneigentueemer As Integer
+                    Dim destverwaltungdurch, destverwaltungmit, destdateneigentuemer As Integer
                     root.Get_Data(CInt(DestinationElement))
                     destverwaltungdurch = root.Get_Verwaltung_Durch()
                     destverwaltungmit = root.Get_Verwaltung_mit()
-                    destdateneigentueemer = root.Get_Dateneigentuemer()
+                    destdateneigentuemer = root.Get_Dateneigentuemer()
                     root.Set_Verwaltung_Durch(rootverwaltungdurch, destverwaltungdurch)
                     root.Set_Verwaltung_mit(rootverwaltungmit, destverwaltungmit)
-                    root.Set_Dateneigentuemer(rootdateneigentümer, destdateneigentueemer)
+                    root.Set_Dateneigentuemer(rootdateneigentuemer, destdateneigentuemer)
                 Next
 
             Case "SERVER"
@@ -402,16 +402,16 @@ Partial Public Class AllgMainObjekte
                 root.Get_Data(RootElement)
                 Dim rootverwaltungdurch As Integer = root.Get_Verwaltung_Durch()
                 Dim rootverwaltungmit As Integer = root.Get_Verwaltung_mit()
-                Dim rootdateneigentümer As Integer = root.Get_Dateneigentuemer()
+                Dim rootdateneigentuemer As Integer = root.Get_Dateneigentuemer()
                 For Each DestinationElement In li
-                    Dim destverwaltungdurch, destverwaltungmit, destdateneigentueemer As Integer
+                    Dim destverwaltungdurch, destverwaltungmit, destdateneigentuemer As Integer
                     root.Get_Data(DestinationElement)
                     destverwaltungdurch = root.Get_Verwaltung_Durch()
                     destverwaltungmit = root.Get_Verwaltung_mit()
-                    destdateneigentueemer = root.Get_Dateneigentuemer()
+                    destdateneigentuemer = root.Get_Dateneigentuemer()
                     root.Set_Verwaltung_Durch(rootverwaltungdurch, destverwaltungdurch)
                     root.Set_Verwaltung_mit(rootverwaltungmit, destverwaltungmit)
-                    root.Set_Dateneigentuemer(rootdateneigentümer, destdateneigentueemer)
+                    root.Set_Dateneigentuemer(rootdateneigentuemer, destdateneigentuemer)
                 Next
 
         End Select

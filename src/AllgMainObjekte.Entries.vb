@@ -80,7 +80,7 @@ Partial Public Class AllgMainObjekte
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ToolStripButton2_Click(sender As Object, e As System.EventArgs) Handles TSBtnAddNew.Click
+    Private Sub TSBtnAddNew_Click(sender As Object, e As System.EventArgs) Handles TSBtnAddNew.Click
 
         ' Unsaved changes are saved only if the user answers Yes; otherwise they are dropped when
         ' the new entry replaces them.
@@ -160,7 +160,7 @@ Partial Public Class AllgMainObjekte
     Function Add_Entry(parentid As Integer)
         Add_New(parentid, txtSequenz.Value)
     End Function
-    Private Sub ToolStripButton1_Click(sender As System.Object, e As EventArgs) Handles TSBtnSave.Click
+    Private Sub TSBtnSave_Click(sender As System.Object, e As EventArgs) Handles TSBtnSave.Click
 
         ' Nothing is saved unless the required-field check passes.
         If Check_Zwingende_Felder() Then

@@ -96,8 +96,8 @@ Partial Public Class AllgMainObjekte
                 Dim Cctl As CheckedListBox = ctl
                 ' ItemCheck fires before the check state changes. This only matters if the handler
                 ' reads the state, and ChangesMade does not.
-                RemoveHandler Cctl.ItemCheck, AddressOf ChecketListBoxChange
-                AddHandler Cctl.ItemCheck, AddressOf ChecketListBoxChange
+                RemoveHandler Cctl.ItemCheck, AddressOf CheckedListBoxChange
+                AddHandler Cctl.ItemCheck, AddressOf CheckedListBoxChange
             End If
 
 
@@ -127,7 +127,7 @@ Partial Public Class AllgMainObjekte
         End If
     End Sub
 
-    Private Sub ChecketListBoxChange(sender As Object, e As ItemCheckEventArgs)
+    Private Sub CheckedListBoxChange(sender As Object, e As ItemCheckEventArgs)
         FormDataChanged = True
     End Sub
 

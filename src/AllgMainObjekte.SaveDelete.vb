@@ -99,7 +99,7 @@ Partial Public Class AllgMainObjekte
     ''' This handler does not delete anything itself. After confirmation it only raises the delete
     ''' event with the parent id read beforehand, and then refreshes the tree search.
     ''' </summary>
-    Private Sub ToolStripButton3_Click(sender As Object, e As EventArgs) Handles TSBtnDelete.Click
+    Private Sub TSBtnDelete_Click(sender As Object, e As EventArgs) Handles TSBtnDelete.Click
         Dim parentid As Integer
         If Mymsg.Show_MessageYesNo(4) = MsgBoxResult.Yes Then
             parentid = DBObject.iparentid.value

@@ -136,7 +136,7 @@ Public Class frmSetNeueBeziehung
   ''' Moving the bookmark on any button press lets the context menu act on the row under the pointer
   ''' rather than the last selected row.
   ''' </summary>
-  Private Sub C1Beziehungen_MouseDown(sender As Object, e As MouseEventArgs) Handles C1Daten.MouseDown
+  Private Sub C1Daten_MouseDown(sender As Object, e As MouseEventArgs) Handles C1Daten.MouseDown
     '---select the row clicked
     Me.C1Daten.Bookmark = Me.C1Daten.RowContaining(e.Y)
   End Sub
