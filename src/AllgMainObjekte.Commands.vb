@@ -26,16 +26,14 @@ Partial Public Class AllgMainObjekte
     ''' </summary>
     Public Function Update_Beziehung(ByVal DestKey As Integer, ByVal DestType As Integer, ByVal Grid As C1TrueDBGrid, ByVal movecopy As Integer) As Object
         Dim srctype As Integer
-        Dim destid As Integer
         Dim i As Integer
         With Grid.SelectedRows
             For i = 0 To .Count - 1
                 ' Every row is checked against the same DestType; only the source type changes,
                 ' read from the row's "Typ" cell.
-                destid = DestType
                 srctype = Datenklasse.Get_Selectiontype(CStr(Grid.Columns.Item("Typ").CellValue(.Item(i))))
 
-                If Globals.Check_Beziehung(TargetDBObject, srctype, destid, Change_Keys) = True Then
+                If Globals.Check_Beziehung(TargetDBObject, srctype, DestType, Change_Keys) = True Then
 
                     'Beziehungen in der gleichen Form
                     Dim o As Object = New Object
@@ -150,16 +148,12 @@ Partial Public Class AllgMainObjekte
                     reptmp.ConnectionString = Globals.sConnectionString
                     reptmp.Mitarbeiternr = Globals.Mitarbeiternr
                     reptmp.TempFilePath = Globals.TmpFilepath
-                    Dim ctrl As New TextBox
                     ' Paramobject names the text box in GroupBox2 whose text becomes the report
                     ' parameter value. Only direct children of GroupBox2 are searched.
-                    ctrl = getControlFromName(GroupBox2, rep("Paramobject"))
-                    Dim wert As String
-                    wert = rep("Parameter").ToString
-                    wert += "'" + ctrl.Text + "'"
+                    Dim ctrl As TextBox = getControlFromName(GroupBox2, rep("Paramobject"))
 
                     ' The parameter name and its value are passed to DefaultReport separately.
-                    reptmp.DefaultReport(CInt(rep("Standardauswertung").ToString), rep("Parameter").ToString, ctrl.Text.ToString, Me.ParentForm.MdiParent)
+                    reptmp.DefaultReport(CInt(rep("Standardauswertung").ToString), rep("Parameter").ToString, ctrl.Text, Me.ParentForm.MdiParent)
 
 
                 End If
@@ -211,14 +205,10 @@ Partial Public Class AllgMainObjekte
         ' left unchanged.
         Select Case Datenklasse.Get_Selectiontype(Me.Type)
             Case _DataClass.DataClass.Struktur_Selectiontype.Funktionen
-                Dim param As String
-                param = Me.txtFunktionsstelle.Text
-                Clipboard.SetText(param)
+                Clipboard.SetText(Me.txtFunktionsstelle.Text)
 
             Case _DataClass.DataClass.Struktur_Selectiontype.Zugang
-                Dim param As String
-                param = Me.txtTGNummer.Text
-                Clipboard.SetText(param)
+                Clipboard.SetText(Me.txtTGNummer.Text)
         End Select
 
 
@@ -227,16 +217,12 @@ Partial Public Class AllgMainObjekte
     Private Sub tsbtnCopy2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbtnCopy2.Click
         Select Case Datenklasse.Get_Selectiontype(Me.Type)
             Case _DataClass.DataClass.Struktur_Selectiontype.Funktionen
-                Dim param As String
                 ' Number and label are joined by one space, for example "A12 Label".
-                param = Me.txtFunktionsstelle.Text + " " + Me.txtBezeichnung.Text
-                Clipboard.SetText(param)
+                Clipboard.SetText(Me.txtFunktionsstelle.Text + " " + Me.txtBezeichnung.Text)
 
 
             Case _DataClass.DataClass.Struktur_Selectiontype.Zugang
-                Dim param As String
-                param = Me.txtTGNummer.Text + " " + Me.txtName.Text
-                Clipboard.SetText(param)
+                Clipboard.SetText(Me.txtTGNummer.Text + " " + Me.txtName.Text)
         End Select
 
     End Sub
@@ -261,9 +247,7 @@ Partial Public Class AllgMainObjekte
         End Try
         Try
 
-            Dim dt As New DataTable
-            dt = o.Get_ParentValues(ParentId)
-            Return dt
+            Return o.Get_ParentValues(ParentId)
         Catch ex As Exception
 
         Finally
@@ -298,8 +282,7 @@ Partial Public Class AllgMainObjekte
         End Try
         Try
 
-            Dim dt As New DataTable
-            dt = o.Get_ParentValues(ParentId)
+            Dim dt As DataTable = o.Get_ParentValues(ParentId)
             ' Parent row columns: 0 = VerwaltungMit, 1 = VerwaltungDurch, 2 = Dateneigentuemer.
             ' The owner is flagged only when a value above -1 is selected. An empty result throws,
             ' the exception is swallowed, and the labels stay black.
@@ -345,7 +328,7 @@ Partial Public Class AllgMainObjekte
     ''' </summary>
     Public Sub Sync_Beziehungen(ByVal RootElement As Integer, ByVal type As String, ByRef tree As DevComponents.AdvTree.AdvTree)
         Dim li As List(Of String) = New List(Of String)
-        Dim li_tmp As List(Of String) = New List(Of String)
+        Dim li_tmp As List(Of String)
         For Each DestinationNode As Node In tree.SelectedNodes
             'check children if existing
             li_tmp = GetChildren(DestinationNode)

@@ -96,7 +96,7 @@ Partial Public Class AllgMainObjekte
         ' sequence value is carried over.
         Add_New(pid, txtSequenz.Value)
         Try
-            Dim dwerte As New DataTable
+            Dim dwerte As DataTable
             If Type = "Berechtigung" Or Type = "Plattform" Or Type = "Server" Then
                 dwerte = Get_Parentvalues()
                 cbboxDateneigentuemer.SelectedValue = dwerte.Rows(0)(2)
@@ -137,7 +137,7 @@ Partial Public Class AllgMainObjekte
         Try
 
 
-            Dim dwerte As New DataTable
+            Dim dwerte As DataTable
             ' Parent values are taken from the first row: column 0 goes to VerwaltungMit, 1 to
             ' VerwaltungDurch and 2 to Dateneigentuemer. An empty table throws on Rows(0); the
             ' catch leaves the combo boxes unchanged.

@@ -520,7 +520,6 @@ Partial Public Class AllgMainObjekte
     Public Sub Init_Comp()
         Try
             Dim DBConnect As New DB.DB_Connection
-            DBConnect = Nothing
             ' The shared connection string is copied into Globals.conn before the object tables
             ' are loaded through it.
             ConnectionString = Globals.sConnectionString

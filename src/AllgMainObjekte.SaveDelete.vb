@@ -169,7 +169,6 @@ Partial Public Class AllgMainObjekte
             form.cbAktiv.Checked = (BeziehungObject.baktiv.value = True)
             form.cbbeziehungstyp.SelectedValue = BeziehungObject.ibeziehungstypnr.value
             'Prüfen ob vorhandene Temporaere Berechtigung mit anzeigen
-            Temporaer_Daten = New DataTable
             Temporaer_Data_Exists = False
             Temporaer_Daten = Datenklasse.Get_Temporaer_Berechtigung(Keyvalue)
             ' Only the first row of the temporary permission is shown and edited. The panel is 227
@@ -199,7 +198,7 @@ Partial Public Class AllgMainObjekte
                 If Not IsDBNull(Temporaer_Daten.Rows(0)("termin")) Then form.DateTimePicker1.Value = Temporaer_Daten.Rows(0)("termin")
             Else
                 form.Panel2.Height = 1
-                form.Height = CInt(form.Height) - 227
+                form.Height -= 227
             End If
             ' ShowDialog blocks until the dialog closes, so DialogResult is final when it is read
             ' below.

@@ -28,10 +28,9 @@ Public Class frmNeueBeziehung
 
         ' This call is required by the designer.
         InitializeComponent()
-        Dim dt As New System.Data.DataTable
         dc.ConnectionString = Globals.sConnectionString
         dc.Mitarbeiternr = Globals.Mitarbeiternr
-        dt = dc.Get_Stammdaten("Beziehungstyp", "Bezeichnung")
+        Dim dt As DataTable = dc.Get_Stammdaten("Beziehungstyp", "Bezeichnung")
         cbbeziehungstyp.DataSource = dt
         cbbeziehungstyp.DisplayMember = "bezeichnung"
         cbbeziehungstyp.ValueMember = "KeyValue"

@@ -70,8 +70,7 @@ Public Class frmSetNeueBeziehung
     ' loads must keep that column order. Width 0 hides the key column.
     If Type = 0 Then
       Dim dc As New _DataClass.DataClass
-      Dim dt As New DataTable
-      dt = dc.Get_Aktive_Funktionsstellen()
+      Dim dt As DataTable = dc.Get_Aktive_Funktionsstellen()
       Me.C1Daten.DataSource = dt
       Me.C1Daten.DataMember = dt.TableName
       Me.C1Daten.Splits(0).DisplayColumns(0).Width = 0
@@ -82,8 +81,7 @@ Public Class frmSetNeueBeziehung
 
     If Type = 1 Then
       Dim dc As New _DataClass.DataClass
-      Dim dt As New DataTable
-      dt = dc.Get_Aktives_Personal()
+      Dim dt As DataTable = dc.Get_Aktives_Personal()
       Me.C1Daten.DataSource = dt
       Me.C1Daten.DataMember = dt.TableName
       Me.C1Daten.Splits(0).DisplayColumns(0).Width = 0
