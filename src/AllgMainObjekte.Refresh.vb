@@ -264,7 +264,7 @@ Partial Public Class AllgMainObjekte
             ' show the administration lists. Type 2 shows the person fields. Types 5 and 6 add
             ' nothing.
             Select Case Datenklasse.Get_Selectiontype(Type)
-                Case 1
+                Case DataClass.Struktur_Selectiontype.Funktionen
                     tsbtncopy1.Visible = True
                     tsbtncopy1.Visible = True
                     lblFunktionsnummer.Visible = True
@@ -289,7 +289,7 @@ Partial Public Class AllgMainObjekte
                         txtFunktionsstelle.Text = ""
                     End Try
 
-                Case 0, 3, 4
+                Case DataClass.Struktur_Selectiontype.Projekt, DataClass.Struktur_Selectiontype.Gewerk, DataClass.Struktur_Selectiontype.Kontakt
                     lblVerwaltungDurch.Visible = True
                     lblVerwaltungMit.Visible = True
                     lblDateneigentuemer.Visible = True
@@ -355,7 +355,7 @@ Partial Public Class AllgMainObjekte
                     Save_Dateneigentuemer = i
 
 
-                Case 2
+                Case DataClass.Struktur_Selectiontype.Personal
                     VerantwQUAVARELMa = Datenklasse.Get_Stammdaten("Personal", "Bezeichnung")
                     Hauptnutzer = Datenklasse.Get_Stammdaten("Personal", "Bezeichnung")
                     lblEmail.Visible = True
@@ -490,13 +490,13 @@ Partial Public Class AllgMainObjekte
         Beziehungen1.Type = Type
 
         lblcid_a.Visible = False
-        If Datenklasse.Get_Selectiontype(Type) = 1 Then
+        If Datenklasse.Get_Selectiontype(Type) = DataClass.Struktur_Selectiontype.Funktionen Then
             ' For selection type 1, the result of the relations refresh overrides the cbCID value
             ' read from the record.
             cbCID.Checked = Beziehungen1.Refresh_Details(Position)
         End If
 
-        If Datenklasse.Get_Selectiontype(Type) <> 1 Then
+        If Datenklasse.Get_Selectiontype(Type) <> DataClass.Struktur_Selectiontype.Funktionen Then
             Beziehungen1.IsRefreshed = False
             Dim cidAusser As Boolean = Beziehungen1.Refresh_Details(Position)
 
