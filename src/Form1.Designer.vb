@@ -39,7 +39,7 @@ Partial Class Form1
     Me.ComboBoxEx1.Location = New System.Drawing.Point(136, 88)
     Me.ComboBoxEx1.Name = "ComboBoxEx1"
     Me.ComboBoxEx1.Size = New System.Drawing.Size(121, 20)
-    Me.ComboBoxEx1.Style = CType(9, DevComponents.DotNetBar.eDotNetBarStyle)
+    Me.ComboBoxEx1.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
     Me.ComboBoxEx1.TabIndex = 0
     '
     'AdvTree1
